@@ -1,0 +1,35 @@
+namespace TrafficLights.TrafficLights {
+    using Microsoft.SPOT;
+    
+    
+    internal class Resources {
+        
+        private static global::System.Resources.ResourceManager resourceMan;
+        
+        public Resources() {
+        }
+        
+        internal static global::System.Resources.ResourceManager ResourceManager {
+            get {
+                if (object.ReferenceEquals(resourceMan, null)) {
+                    global::System.Resources.ResourceManager temp = new global::System.Resources.ResourceManager("TrafficLights.Resources", typeof(Resources).Assembly);
+                    resourceMan = temp;
+                }
+                return resourceMan;
+            }
+        }
+        
+        internal static Microsoft.SPOT.Font GetFont(Resources.FontResources id) {
+            object resourceObj = ((object)(Microsoft.SPOT.ResourceUtility.GetObject(ResourceManager, id)));
+            return ((Microsoft.SPOT.Font)(resourceObj));
+        }
+
+        [global::System.Serializable()]
+        internal enum FontResources : short {
+
+            small = 13070,
+            
+            NinaB = 18060,
+        }
+    }
+}
