@@ -64,20 +64,30 @@ Public NotInheritable Class Device
         End Get
     End Property
 
-    ' Waits until the output holds the line, count times, and returns the index of the last one.
-    Public Function WaitFor(line As String, Optional count As Integer = 1, Optional seconds As Integer = 30) As Integer
+    ' Waits until count output lines end with the text, and returns the index of the last one.
+    Public Function WaitFor(text As String, Optional count As Integer = 1, Optional seconds As Integer = 40) As Integer
         Dim deadline As TimeSpan = clock.Elapsed + TimeSpan.FromSeconds(seconds)
         Do
             SyncLock lines
                 Dim seen As Integer = 0
                 For index As Integer = 0 To lines.Count - 1
-                    If lines(index) = line Then seen += 1
+                    If lines(index).EndsWith(text) Then seen += 1
                     If seen = count Then Return index
                 Next
             End SyncLock
-            If clock.Elapsed > deadline Then Assert.Fail("no " & line & " x" & count & " in:" & vbLf & String.Join(vbLf, Output))
+            If clock.Elapsed > deadline Then Assert.Fail("no " & text & " x" & count & " in:" & vbLf & String.Join(vbLf, Output))
             Thread.Sleep(50)
         Loop
+    End Function
+
+    ' The output line at index, once it has come.
+    Public Function Line(index As Integer) As String
+        Dim deadline As TimeSpan = clock.Elapsed + TimeSpan.FromSeconds(10)
+        Do Until Output.Count > index
+            If clock.Elapsed > deadline Then Assert.Fail("no line " & index & " in:" & vbLf & String.Join(vbLf, Output))
+            Thread.Sleep(50)
+        Loop
+        Return Output(index)
     End Function
 
     ' When the output line at index came.

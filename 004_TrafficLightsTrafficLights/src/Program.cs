@@ -70,6 +70,7 @@ namespace TrafficLights.TrafficLights
             count = 0;
 
             pedestrianTimer = new Gadgeteer.Timer(2000);
+            pedestrianTimer.Tick += pedestrianTimer_Tick;
             pedestrianWaiting = false;
 
         }
@@ -209,6 +210,17 @@ namespace TrafficLights.TrafficLights
                         break;
             }
 
+        }
+
+        /// <summary>
+        /// Ends the all-red hold: the request is used up and the main timer carries on with the
+        /// phase after the all-red one.
+        /// </summary>
+        private void pedestrianTimer_Tick(Gadgeteer.Timer timer)
+        {
+            timer.Stop();
+            pedestrianWaiting = false;
+            this.timer.Start();
         }
 
         private void button_ButtonPressed(GTM.GHIElectronics.Button sender, GTM.GHIElectronics.Button.ButtonState state)
