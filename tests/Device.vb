@@ -8,6 +8,7 @@ Public NotInheritable Class Device
 
     Private Shared ReadOnly Root As String = FindRoot()
     Private ReadOnly process As Process
+    Private ReadOnly reader As Thread
     Private ReadOnly clock As Stopwatch = Stopwatch.StartNew()
     Public ReadOnly Folder As String = Directory.CreateTempSubdirectory("device").FullName
     Private ReadOnly lines As New List(Of String)
@@ -23,14 +24,19 @@ Public NotInheritable Class Device
         Dim start As New ProcessStartInfo("dotnet", Path.Combine(output, Path.GetFileName(project) & ".dll")) With {
             .WorkingDirectory = Folder, .RedirectStandardInput = True, .RedirectStandardOutput = True}
         process = Process.Start(start)
-        AddHandler process.OutputDataReceived, Sub(sender, e)
-                                                   If e.Data Is Nothing Then Return
-                                                   SyncLock lines
-                                                       lines.Add(e.Data)
-                                                       times.Add(clock.Elapsed)
-                                                   End SyncLock
-                                               End Sub
-        process.BeginOutputReadLine()
+        ' Its own thread reads the output, so that a line is stamped when it comes: the tests run
+        ' on the thread pool and hold its threads while they wait, so its callbacks came late.
+        reader = New Thread(Sub()
+                                Dim text As String = process.StandardOutput.ReadLine()
+                                Do Until text Is Nothing
+                                    SyncLock lines
+                                        lines.Add(text)
+                                        times.Add(clock.Elapsed)
+                                    End SyncLock
+                                    text = process.StandardOutput.ReadLine()
+                                Loop
+                            End Sub) With {.IsBackground = True}
+        reader.Start()
     End Sub
 
     Private Shared Function FindRoot() As String
@@ -52,7 +58,7 @@ Public NotInheritable Class Device
     Public Function Finish() As List(Of String)
         process.StandardInput.Close()
         Assert.True(process.WaitForExit(60000), "the program did not end")
-        process.WaitForExit()
+        reader.Join()
         Return Output
     End Function
 
@@ -99,6 +105,7 @@ Public NotInheritable Class Device
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If Not process.HasExited Then process.Kill()
+        reader.Join()
         process.Dispose()
         Directory.Delete(Folder, True)
     End Sub
