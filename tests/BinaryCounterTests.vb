@@ -23,6 +23,7 @@ Public Class BinaryCounterTests
     <Fact>
     Public Sub GoesBackToZeroAfter255()
         Dim shown As List(Of String) = AfterPresses(256)
-        Assert.Equal({"0000001", "1111111", "0000000"}, {shown(63), shown(126), shown(255)})
+        ' From 128 on the seven lights show the count less 128: 192 lights 7 alone, as 64 does.
+        Assert.Equal({"0000001", "1111111", "0000001", "0000000"}, {shown(63), shown(126), shown(191), shown(255)})
     End Sub
 End Class

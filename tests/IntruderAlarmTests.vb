@@ -61,6 +61,8 @@ Public Class AlarmCancelTests
             Assert.Contains("Speaker[4] Stop", output)
             Dim saved As String() = IntruderAlarmTests.Alerts(alarm)
             Assert.EndsWith("]Alarm cancelled: low light level.", saved(1))
+            ' Only the raised alarm is cancelled: the low readings after it log nothing more.
+            Assert.Equal(2, saved.Length)
             Assert.DoesNotContain(saved, Function(line) line.Contains("Police"))
         End Using
     End Sub

@@ -78,6 +78,7 @@ Partial Public Class Program
 
 
         ' Reset timer
+        timer.Stop()
         timer = New Gadgeteer.Timer(1000)
 
         ' Display rectangles on screen

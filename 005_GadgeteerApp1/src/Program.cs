@@ -80,7 +80,8 @@ namespace GadgeteerApp1
             // Each step takes the quotient by a power of two, then keeps only the remainder for
             // the next step, so lights 7 down to 1 stand for 64, 32, 16, 8, 4, 2 and 1. For a
             // count of 37, lights 6, 3 and 1 are on (32 + 4 + 1).
-            if((num2 = num / 64) == 1){
+            // The lights hold only the low seven bits: from 128 on they show the count less 128.
+            if((num2 = num / 64 % 2) == 1){
                 led7r.TurnLightOn(7, false);
             }
             else{

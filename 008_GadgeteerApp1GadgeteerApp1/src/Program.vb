@@ -25,6 +25,8 @@ Public Class Program
     Private melody As Gadgeteer.Modules.Edu.Ghi.Melody = New Gadgeteer.Modules.Edu.Ghi.Melody()
     Dim amountLight As Double
     Dim startTime As DateTime = DateTime.Now
+    ' True from an alert until a dark reading cancels it: only a raised alarm is logged as cancelled.
+    Dim alarmRaised As Boolean
 
     ' This property provides access to the Mainboard API. This is normally not necessary for an sketch.
     Protected Shared Shadows Property Mainboard() As GHIElectronics.Gadgeteer.FEZCerberus
@@ -75,7 +77,7 @@ Public Class Program
         ' The CRLF keeps each message on its own line in alerts.txt.
         Dim fileData() As Byte = System.Text.Encoding.UTF8.GetBytes(msg & vbCrLf)
         Debug.Print(msg)
-        Dim file As System.IO.FileStream
+        Dim file As System.IO.FileStream = Nothing
         Dim sdDev As GT.StorageDevice
         ' Without a card the message only reaches the debug output and is not stored.
         If (sdCard.IsCardInserted = True) Then
@@ -89,8 +91,9 @@ Public Class Program
                 file.Close()
             Catch ex As Exception
                 ' Any error while opening or writing is swallowed so the timer keeps ticking, and
-                ' the unmount below still runs.
+                ' the unmount below still runs. A file left open by the error is closed first.
                 ex.GetType()
+                If file IsNot Nothing Then file.Close()
             End Try
             ' The card is mounted and unmounted around every single message, so it is not left
             ' mounted between writes.
@@ -111,6 +114,7 @@ Public Class Program
             Debug.Print("Intruder detected")
             tunes.Play(Me.melody)
             saveIntruderAlert("Alert! Light level: " & amountLight.ToString())
+            alarmRaised = True
             ' The police timer runs once, 12 s after it is started, so "Police called" is logged
             ' only if no dark reading stops it first.
             policeTimer.Start()
@@ -122,7 +126,8 @@ Public Class Program
             ' low.
             policeTimer.Stop()
             Dim uptime As TimeSpan = DateTime.Now - startTime
-            saveIntruderAlert("Alarm cancelled: low light level.")
+            If alarmRaised Then saveIntruderAlert("Alarm cancelled: low light level.")
+            alarmRaised = False
         End If
 
     End Sub
