@@ -36,9 +36,7 @@ namespace Clicker.Clicker
 
         internal static global::Microsoft.SPOT.Font GetFont(Resources.FontResources id)
         {
-            global::Microsoft.SPOT.Font font;
-            font = ((global::Microsoft.SPOT.Font)(global::Microsoft.SPOT.ResourceUtility.GetObject(Resources.ResourceManager, id)));
-            return font;
+            return ((global::Microsoft.SPOT.Font)(global::Microsoft.SPOT.ResourceUtility.GetObject(Resources.ResourceManager, id)));
         }
 
         /// <summary>

@@ -25,8 +25,7 @@ namespace Drawing.Drawing
                     Resources.manager = new System.Resources.ResourceManager("Drawing.Resources",
                         typeof (Resources).Assembly);
                 }
-                System.Resources.ResourceManager _manager_ = manager;
-                return _manager_;
+                return manager;
             }
         }
 
@@ -35,9 +34,7 @@ namespace Drawing.Drawing
         /// </summary>
         internal static Microsoft.SPOT.Font GetFont(Resources.FontResources id)
         {
-            Microsoft.SPOT.Font f =
-                (Microsoft.SPOT.Font) Microsoft.SPOT.ResourceUtility.GetObject(Resources.ResourceManager, id);
-            return f;
+            return (Microsoft.SPOT.Font) Microsoft.SPOT.ResourceUtility.GetObject(Resources.ResourceManager, id);
         }
 
         /// <summary>

@@ -20,14 +20,12 @@ namespace GadgeteerApp1.GadgeteerApp1 {
                 if (manager == null) {
                     manager = new System.Resources.ResourceManager("GadgeteerApp1.Resources", typeof(Resources).Assembly);
                 }
-                System.Resources.ResourceManager resourceManager = manager;
-                return resourceManager;
+                return manager;
             }
         }
 
         internal static Microsoft.SPOT.Font GetFont(Resources.FontResources id) {
-            Microsoft.SPOT.Font font = (Microsoft.SPOT.Font)Microsoft.SPOT.ResourceUtility.GetObject(ResourceManager, id);
-            return font;
+            return (Microsoft.SPOT.Font)Microsoft.SPOT.ResourceUtility.GetObject(ResourceManager, id);
         }
 
         [System.Serializable()]

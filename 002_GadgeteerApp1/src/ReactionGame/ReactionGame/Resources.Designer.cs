@@ -7,16 +7,14 @@ namespace ReactionGame.ReactionGame {
         }
         internal static System.Resources.ResourceManager ResourceManager {
             get {
-                if ((object)(manager) == null) {
+                if (manager == null) {
                     manager = new System.Resources.ResourceManager("ReactionGame.Resources", typeof(Resources).Assembly);
                 }
-                System.Resources.ResourceManager temp1 = manager;
-                return temp1;
+                return manager;
             }
         }
         internal static Microsoft.SPOT.Font GetFont(Resources.FontResources id) {
-            Microsoft.SPOT.Font temp2 = ((Microsoft.SPOT.Font)(ResourceUtility.GetObject(ResourceManager, id)));
-            return temp2;
+            return ((Microsoft.SPOT.Font)(ResourceUtility.GetObject(ResourceManager, id)));
         }
         [Serializable()]
         internal enum FontResources : short {

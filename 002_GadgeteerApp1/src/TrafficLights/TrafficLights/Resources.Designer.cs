@@ -12,16 +12,14 @@ namespace TrafficLights.TrafficLights {
         internal static global::System.Resources.ResourceManager ResourceManager {
             get {
                 if (object.ReferenceEquals(resourceMan, null)) {
-                    global::System.Resources.ResourceManager temp = new global::System.Resources.ResourceManager("TrafficLights.Resources", typeof(Resources).Assembly);
-                    resourceMan = temp;
+                    resourceMan = new global::System.Resources.ResourceManager("TrafficLights.Resources", typeof(Resources).Assembly);
                 }
                 return resourceMan;
             }
         }
         
         internal static Microsoft.SPOT.Font GetFont(Resources.FontResources id) {
-            object resourceObj = ((object)(Microsoft.SPOT.ResourceUtility.GetObject(ResourceManager, id)));
-            return ((Microsoft.SPOT.Font)(resourceObj));
+            return ((Microsoft.SPOT.Font)(Microsoft.SPOT.ResourceUtility.GetObject(ResourceManager, id)));
         }
 
         [global::System.Serializable()]

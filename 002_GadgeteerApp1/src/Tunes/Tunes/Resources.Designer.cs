@@ -12,7 +12,7 @@ namespace Tunes.Tunes {
         {
             get
             {
-                if ((object)manager == null)
+                if (manager == null)
                 {
                     manager = new global::System.Resources.ResourceManager("Tunes.Resources",
                         typeof(Resources).Assembly);
