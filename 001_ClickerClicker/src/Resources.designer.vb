@@ -20,8 +20,7 @@ Friend Class Resources
     Friend Shared ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
         Get
             If Object.ReferenceEquals(manager, Nothing) Then
-                Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("Clicker.Resources", GetType(Resources).Assembly)
-                manager = temp
+                manager = New Global.System.Resources.ResourceManager("Clicker.Resources", GetType(Resources).Assembly)
             End If
             Return manager
         End Get

@@ -32,7 +32,7 @@ namespace GadgeteerApp1
         {
             get
             {
-                if ((object)Resources.manager == null)
+                if (Resources.manager == null)
                 {
                     Resources.manager = new global::System.Resources.ResourceManager("GadgeteerApp1.Resources", typeof(Resources).Assembly);
                 }

@@ -22,8 +22,7 @@ Friend Class Resources
     Friend Shared ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
         Get
             If Object.ReferenceEquals(resourceMan, Nothing) Then
-                Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("VBStopWatch.Resources", GetType(Resources).Assembly)
-                resourceMan = temp
+                resourceMan = New Global.System.Resources.ResourceManager("VBStopWatch.Resources", GetType(Resources).Assembly)
             End If
             Return resourceMan
         End Get
@@ -33,7 +32,7 @@ Friend Class Resources
     '''  Looks up a localized resource of type Microsoft.SPOT.Font.
     '''</summary>
     Friend Shared Function GetFont(ByVal id As FontResources) As Microsoft.SPOT.Font
-        Return CType(Microsoft.SPOT.ResourceUtility.GetObject(ResourceManager, CType(id, System.Enum)), Microsoft.SPOT.Font)
+        Return CType(Microsoft.SPOT.ResourceUtility.GetObject(ResourceManager, id), Microsoft.SPOT.Font)
     End Function
     
     <Global.System.Serializable()>  _

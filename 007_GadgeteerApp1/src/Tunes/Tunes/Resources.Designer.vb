@@ -19,8 +19,7 @@ Namespace Tunes.Tunes
         Friend Shared ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
             Get
                 If Object.ReferenceEquals(resourceMan, Nothing) Then
-                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("Tunes.Resources", GetType(Resources).Assembly)
-                    resourceMan = temp
+                    resourceMan = New Global.System.Resources.ResourceManager("Tunes.Resources", GetType(Resources).Assembly)
                 End If
                 Return resourceMan
             End Get
