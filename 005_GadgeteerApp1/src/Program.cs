@@ -63,7 +63,6 @@ namespace GadgeteerApp1
             led7r.TurnLightOn(7, false);            
         }
 
-        //Program.joystick_JoystickPressed
         void joystick_JoystickPressed(Joystick sender, Joystick.JoystickState state)
         {
             Debug.Print("Joystick pressed");
@@ -75,55 +74,54 @@ namespace GadgeteerApp1
                 count = 0;
             }
             Debug.Print(count.ToString());
-            int num = count;
-            int num2;
+            int remainder = count;
             // Each step takes the quotient by a power of two, then keeps only the remainder for
             // the next step, so lights 7 down to 1 stand for 64, 32, 16, 8, 4, 2 and 1. For a
             // count of 37, lights 6, 3 and 1 are on (32 + 4 + 1).
             // The lights hold only the low seven bits: from 128 on they show the count less 128.
-            if((num2 = num / 64 % 2) == 1){
+            if(remainder / 64 % 2 == 1){
                 led7r.TurnLightOn(7, false);
             }
             else{
                 led7r.TurnLightOff(7);
             }            
-            num %= 64;
-            if((num2 = num / 32) == 1){
+            remainder %= 64;
+            if(remainder / 32 == 1){
                 led7r.TurnLightOn(6, false);
             }
             else{
                 led7r.TurnLightOff(6);
             }
-            num %= 32;
-            if((num2 = num / 16) == 1){
+            remainder %= 32;
+            if(remainder / 16 == 1){
                 led7r.TurnLightOn(5, false);
             }
             else{
                 led7r.TurnLightOff(5);
             }
-            num %= 16;
-            if((num2 = num / 8) == 1){
+            remainder %= 16;
+            if(remainder / 8 == 1){
                 led7r.TurnLightOn(4, false);
             }
             else{
                 led7r.TurnLightOff(4);
             }
-            num %= 8;
-            if((num2 = num / 4) == 1){
+            remainder %= 8;
+            if(remainder / 4 == 1){
                 led7r.TurnLightOn(3, false);
             }
             else{
                 led7r.TurnLightOff(3);
             }
-            num %= 4;
-            if((num2 = num / 2) == 1){
+            remainder %= 4;
+            if(remainder / 2 == 1){
                 led7r.TurnLightOn(2, false);
             }
             else{
                 led7r.TurnLightOff(2);
             }
-            num %= 2;
-            if((num2 = num / 1) == 1){
+            remainder %= 2;
+            if(remainder / 1 == 1){
                 led7r.TurnLightOn(1, false);
             }
             else{
