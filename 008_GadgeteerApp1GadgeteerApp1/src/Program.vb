@@ -92,7 +92,6 @@ Public Class Program
             Catch ex As Exception
                 ' Any error while opening or writing is swallowed so the timer keeps ticking, and
                 ' the unmount below still runs. A file left open by the error is closed first.
-                ex.GetType()
                 If file IsNot Nothing Then file.Close()
             End Try
             ' The card is mounted and unmounted around every single message, so it is not left
@@ -125,7 +124,6 @@ Public Class Program
             ' Stopping here keeps a pending police entry from being logged once the light has gone
             ' low.
             policeTimer.Stop()
-            Dim uptime As TimeSpan = DateTime.Now - startTime
             If alarmRaised Then saveIntruderAlert("Alarm cancelled: low light level.")
             alarmRaised = False
         End If
